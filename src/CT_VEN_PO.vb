@@ -268,9 +268,9 @@ Public Class CT_VEN_PO
             Dim HEADER_STYLE_CENTER As New DataGridViewCellStyle With {.Font = New Font("Segoe UI", 8.25, FontStyle.Regular), .Alignment = DataGridViewContentAlignment.MiddleCenter}
             Dim GRAND_STYLE As New DataGridViewCellStyle With {.Font = New Font("Segoe UI", 9, FontStyle.Regular), .Alignment = DataGridViewContentAlignment.MiddleCenter}
 
-            Dim IMG_ADD As Image = Image.FromFile(Application.StartupPath & "\File\IMG\Search.png")
+            Dim IMG_ADD As Image = Image.FromFile(IO.Path.Combine(Application.StartupPath, "File", "IMG", "Search.png"))
             Query.ToList.ForEach(Sub(r)
-                                     DGV_NEW = MyNewDataGridView(Me)
+                                     DGV_NEW = MyNewDataGridView(Me, r.VendID, r.VendName, IMG_ADD)
                                      PO_DT.AsEnumerable.Where(Function(T) T("var_venid") = r.VendID).ToList.ForEach(Sub(T)
                                                                                                                         With DGV_NEW.Rows
                                                                                                                             ' Values are added by position, so this order must
@@ -302,6 +302,23 @@ Public Class CT_VEN_PO
             Loading_Message(MSG_TYPE.Error, MSG_KEY.Error, ex.Message)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Adds a tab page named by the vendor id and titled by its name, holding a grid with the columns in the
+    ''' order MyPOByVendor adds values; the first three get the lookup button.
+    ''' </summary>
+    Function MyNewDataGridView(ByVal p_form As CT_VEN_PO, ByVal p_venid As String, ByVal p_venname As String, ByVal p_image As Image) As CustomDataGridView
+        Dim DGV As New CustomDataGridView With {.Dock = DockStyle.Fill, .IsDisplayRowNumber = True, .RowHeadersWidth = 30, .ShowButton = True, .ShowButtonImage = p_image, .ShowButtonIndex = {0, 1, 2}}
+        For Each c In {"Name of Food", "Item Name", "Uom ID", "Table", "Qty Per Table", "Total Qty", "Qty Order", "Remark", "Location ID", "Assembly ID", "Item ID", "PO No", "PO Line No"}
+            DGV.Columns.Add(c, c)
+        Next
+        AddHandler DGV.CellValueChanged, AddressOf p_form.MyGrid_CellValueChanged
+        AddHandler DGV.EditingControlShowing, AddressOf p_form.MyShow_EditingControlShowing
+        Dim TP As New TabPage(p_venname) With {.Name = p_venid}
+        TP.Controls.Add(DGV)
+        p_form.TC.TabPages.Add(TP)
+        Return DGV
+    End Function
 
     Sub MyGenerate()
         Dim GENERATE As New CT_MUL_SO

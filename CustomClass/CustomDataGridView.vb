@@ -1,0 +1,67 @@
+''' <summary>
+''' A DataGridView with row numbers, a lookup button (att_Button) on the current cell of the ShowButtonIndex
+''' columns, and a tick box in the header of a Boolean first column that ticks every row.
+''' </summary>
+Public Class CustomDataGridView
+    Inherits DataGridView
+    Property IsDisplayRowNumber As Boolean
+    Property IsNumberDoubleIndex As Integer() = {}
+    Property IsNumberDoubleFormatIndex As String() = {}
+    Property IsNumberIntegerIndex As Integer() = {}
+    Property IsNumberIntegerFormatIndex As String() = {}
+    Property ShowButton As Boolean
+    Property ShowButtonImage As Image
+    Property ShowButtonIndex As Integer() = {}
+    Public ReadOnly att_Button As New Button With {.Visible = False, .FlatStyle = FlatStyle.Flat, .TabStop = False, .Cursor = Cursors.Hand}
+
+    Sub New()
+        Controls.Add(att_Button)
+    End Sub
+    Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
+        MyBase.OnCurrentCellChanged(e)
+        Dim cell As DataGridViewCell = CurrentCell
+        att_Button.Visible = ShowButton AndAlso cell IsNot Nothing AndAlso ShowButtonIndex.Contains(cell.ColumnIndex)
+        If att_Button.Visible Then
+            Dim r As Rectangle = GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False)
+            att_Button.Image = ShowButtonImage
+            att_Button.Tag = cell.OwningColumn.Name
+            att_Button.SetBounds(r.Right - r.Height, r.Top, r.Height, r.Height)
+        End If
+    End Sub
+    Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+        e.Control.Tag = CurrentCell.OwningColumn.Name
+        MyBase.OnEditingControlShowing(e)
+    End Sub
+    Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
+        MyBase.OnCurrentCellDirtyStateChanged(e)
+        ' A tick counts at once, not only when the cell is left.
+        If IsCurrentCellDirty AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell Then CommitEdit(DataGridViewDataErrorContexts.Commit)
+    End Sub
+    Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+        ' A bound row takes the value at once, so that its table (Select, Update) sees it.
+        If e.RowIndex >= 0 Then TryCast(Rows(e.RowIndex).DataBoundItem, DataRowView)?.EndEdit()
+        MyBase.OnCellValueChanged(e)
+    End Sub
+    Protected Overrides Sub OnRowPostPaint(ByVal e As DataGridViewRowPostPaintEventArgs)
+        MyBase.OnRowPostPaint(e)
+        If IsDisplayRowNumber Then TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString, Font, New Rectangle(e.RowBounds.Left, e.RowBounds.Top, RowHeadersWidth, e.RowBounds.Height), ForeColor)
+    End Sub
+    Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
+        MyBase.OnDataBindingComplete(e)
+        If ColumnCount > 0 AndAlso TypeOf Columns(0) Is DataGridViewCheckBoxColumn AndAlso Not Controls.OfType(Of CheckBox).Any Then
+            Dim box As New CheckBox With {.Size = New Size(14, 14), .Location = New Point(RowHeadersWidth + 4, 5)}
+            AddHandler box.Click, AddressOf MyCheckAll
+            Controls.Add(box)
+        End If
+    End Sub
+    Sub MyCheckAll(ByVal sender As Object, ByVal e As EventArgs)
+        EndEdit()
+        For Each r As DataGridViewRow In Rows
+            If Not r.IsNewRow Then r.Cells(0).Value = CType(sender, CheckBox).Checked
+        Next
+    End Sub
+End Class
+
+Public Class MyTableLayoutPanel
+    Inherits TableLayoutPanel
+End Class

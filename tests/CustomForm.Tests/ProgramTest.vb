@@ -1,0 +1,82 @@
+Imports Xunit
+Imports MySql.Data.MySqlClient
+Imports CustomClass.CustomModule
+<Assembly: CollectionBehavior(DisableTestParallelization:=True, MaxParallelThreads:=1)>
+
+''' <summary>
+''' Starts the program as its Main does (without the message loop), reloads db/schema.sql with the rows below,
+''' records the messages instead of showing them (a Confirm is answered with Answer), and closes the main window
+''' after each test.
+''' </summary>
+Public MustInherit Class ProgramTest
+    Implements IDisposable
+    Protected ReadOnly Messages As New List(Of String)
+    Protected Answer As Boolean = True
+
+    Sub New()
+        FRM_MAIN.MyStart()
+        ' The screens read their art beside the program, which under the test host is the host.
+        Dim img As String = IO.Path.Combine(Application.StartupPath, "File", "IMG")
+        IO.Directory.CreateDirectory(img)
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "File", "IMG", "Search.png"), IO.Path.Combine(img, "Search.png"), True)
+        If IO.Directory.Exists(Attach_Path) Then IO.Directory.Delete(Attach_Path, True)
+        Using con As New MySqlConnection(ConnectionString)
+            Call New MySqlScript(con, IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql"))).Execute()
+        End Using
+        MyExecute("INSERT INTO ame_mt_cla VALUES ('C1', 'Class One', 'Old remark', 0), ('C2', 'Class Two', NULL, NULL), ('CX', 'Class Closed', NULL, 1);
+            INSERT INTO ame_mt_loc VALUES ('L1', 'Hall', 0), ('L2', 'Garden', 0), ('L3', 'Roof', NULL), ('L9', 'Gone', 1);
+            INSERT INTO ame_mt_cla_loc VALUES ('C1', 'L1', 'Hall A');
+            INSERT INTO ame_ar_so VALUES ('SO1', 'L1', '2026-12-01', 'Open', 'Wedding'), ('SO2', 'L1', '2026-12-02', 'Open', NULL), ('SO3', 'L2', '2026-12-03', 'Open', NULL);
+            INSERT INTO ame_ar_so_det VALUES ('SO1', 1, 'F1', 10, 'no chili'), ('SO2', 1, 'F2', 3, NULL), ('SO3', 1, 'F1', 5, NULL);
+            INSERT INTO ame_mt_ite VALUES ('F1', 'Fried Rice', 'IA', 'PLATE', NULL, 0), ('F2', 'Soup', 'IA', 'BOWL', NULL, 0),
+                ('I1', 'Rice', 'IP', 'KG', 'V1', 0), ('I2', 'Egg', 'IP', 'PCS', 'V2', 0), ('I3', 'Water', 'NIP', 'L', 'V1', 0);
+            INSERT INTO ame_mt_ite_ass VALUES ('F1', 'I1', 0.25), ('F1', 'I2', 2), ('F2', 'I3', 1.5);
+            INSERT INTO ame_mt_ite_uom VALUES ('I1', 'KG'), ('I1', 'G');
+            INSERT INTO ame_mt_ven VALUES ('V1', 'Vendor One'), ('V2', 'Vendor Two');
+            INSERT INTO ame_mt_rep VALUES ('so.rpt', 'Sale Order', 'AME'), ('other.rpt', 'Other', 'XYZ');", {})
+        MessageHandler = Function(t, s)
+                             Messages.Add(s)
+                             Return Answer
+                         End Function
+        F.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the screen of the main menu's item p_item, as a click on it does.
+    ''' </summary>
+    Protected Function Open(Of T As Form)(ByVal p_item As Integer) As T
+        CType(F, FRM_MAIN).M_MAIN.Items(p_item).PerformClick()
+        Return F.MdiChildren.OfType(Of T).Last
+    End Function
+
+    ''' <summary>
+    ''' A mouse click on p_ctrl.
+    ''' </summary>
+    Protected Sub Click(ByVal p_ctrl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p_ctrl, {EventArgs.Empty})
+    End Sub
+
+    Protected Function Rows(ByVal p_sql As String) As DataRowCollection
+        Return MyFill(p_sql, {}).Tables(0).Rows
+    End Function
+
+    ''' <summary>
+    ''' Runs p_act on the next modal form of type T once it shows, and closes it unless p_act did.
+    ''' </summary>
+    Protected Sub OnDialog(Of T As Form)(ByVal p_act As Action(Of T))
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim d As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                If d Is Nothing Then Exit Sub
+                                tm.Stop()
+                                p_act(d)
+                                If d.Visible Then d.Close()
+                            End Sub
+        tm.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        F.Close()
+        MessageHandler = Nothing
+    End Sub
+End Class
