@@ -6,10 +6,10 @@ Imports CustomClass
 Public Class AR_SO
     Inherits Form
     Public WithEvents B_N As New Button With {.Text = "Next"}
-    ReadOnly T_ID As New TextBox With {.ReadOnly = True}, T_LOC As New TextBox With {.ReadOnly = True}, T_STATUS As New TextBox With {.ReadOnly = True}
-    ReadOnly T_DESC As New TextBox With {.ReadOnly = True, .Width = 300}
+    Friend ReadOnly T_ID As New TextBox With {.ReadOnly = True}, T_LOC As New TextBox With {.ReadOnly = True}, T_STATUS As New TextBox With {.ReadOnly = True}
+    Friend ReadOnly T_DESC As New TextBox With {.ReadOnly = True, .Width = 300}
     ReadOnly D_DATE As New DateTimePicker With {.Enabled = False}
-    ReadOnly DGV1 As New CustomDataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .IsDisplayRowNumber = True}
+    Friend ReadOnly DGV1 As New CustomDataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .IsDisplayRowNumber = True}
 
     Sub New()
         Name = "AR_SO" : Tag = "AR_SO" : Text = "Sale Order"

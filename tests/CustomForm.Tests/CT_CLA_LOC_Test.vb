@@ -8,13 +8,8 @@ Public Class CT_CLA_LOC_Test
     Function Ids(ByVal p_grid As DataGridView) As String
         Return String.Join(",", p_grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value))
     End Function
-    ''' <summary>
-    ''' Types p_class into the class box and leaves it.
-    ''' </summary>
     Sub Pick(ByVal p_class As String)
-        Form.T_CLA.Focus()
-        Form.T_CLA.Text = p_class
-        Form.DGV1.Focus()
+        Type(Form.T_CLA, p_class, Form.DGV1)
     End Sub
 
     <Fact> Sub Open_ListsActiveLocationsAndNoneAssigned()

@@ -56,6 +56,15 @@ Public MustInherit Class ProgramTest
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p_ctrl, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>
+    ''' Types p_text into p_box and leaves it for p_next.
+    ''' </summary>
+    Protected Sub Type(ByVal p_box As TextBox, ByVal p_text As String, ByVal p_next As Control)
+        p_box.Focus()
+        p_box.Text = p_text
+        p_next.Focus()
+    End Sub
+
     Protected Function Rows(ByVal p_sql As String) As DataRowCollection
         Return MyFill(p_sql, {}).Tables(0).Rows
     End Function
