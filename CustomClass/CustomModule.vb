@@ -60,7 +60,10 @@ Public Module CustomModule
         Edit
         Delete
     End Enum
-    Public ARR_INDEX(100) As Integer
+    ''' <summary>
+    ''' The current row of each paged screen (OFFSET); -1 before the first, so that MOVE_N shows the first row.
+    ''' </summary>
+    Public ARR_INDEX() As Integer = Enumerable.Repeat(-1, 101).ToArray
 #End Region
 #Region "Data"
     Function MyCommand(ByVal p_sql As String, ByVal p_param As IEnumerable(Of Object)) As MySqlCommand

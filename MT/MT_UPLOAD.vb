@@ -7,7 +7,7 @@ Imports CustomClass
 Public Class MT_UPLOAD
     Inherits Form
     Property Param As New List(Of Object)
-    ReadOnly L_FILE As New ListBox With {.Dock = DockStyle.Fill}
+    Friend ReadOnly L_FILE As New ListBox With {.Dock = DockStyle.Fill}
     WithEvents B_ADD As New Button With {.Text = "Add Files", .Dock = DockStyle.Bottom}
 
     Sub New()

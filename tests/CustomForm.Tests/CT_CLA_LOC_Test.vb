@@ -50,10 +50,7 @@ Public Class CT_CLA_LOC_Test
     End Sub
 
     <Fact> Sub ButtonDialog_PicksClass()
-        OnDialog(Of DIALOG)(Sub(d)
-                                d.DGV.Rows(0).Selected = True
-                                d.DialogResult = DialogResult.OK
-                            End Sub)
+        PickInDialog(0)
         Form.B_CLA.PerformClick()
         Assert.Equal("C1", Form.T_CLA.Text)
         Assert.Equal("L1", Ids(Form.DGV2))

@@ -23,10 +23,7 @@ Public Class CT_MUL_SO_Test
         Assert.Equal("C2|Class Two|", Form.T_CLA.Text & "|" & Form.T_CLA_NAME.Text & "|" & Form.T_DESC.Text)
         Assert.Equal("", Orders())
         Form.T_CLA.Text = "One"
-        OnDialog(Of DIALOG)(Sub(d)
-                                d.DGV.Rows(0).Selected = True
-                                d.DialogResult = DialogResult.OK
-                            End Sub)
+        PickInDialog(0)
         Form.B_CLA.PerformClick()
         Assert.Equal("SO1,SO2", Orders())
         Assert.Empty(Messages)

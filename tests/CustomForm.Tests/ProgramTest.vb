@@ -84,6 +84,16 @@ Public MustInherit Class ProgramTest
         tm.Start()
     End Sub
 
+    ''' <summary>
+    ''' Picks row p_row of the next lookup DIALOG, as a double-click on it does.
+    ''' </summary>
+    Protected Sub PickInDialog(ByVal p_row As Integer)
+        OnDialog(Of CustomClass.DIALOG)(Sub(d)
+                                            d.DGV.Rows(p_row).Selected = True
+                                            d.MyPick()
+                                        End Sub)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         F.Close()
         MessageHandler = Nothing
