@@ -4,9 +4,11 @@
 set -eo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
+data=/tmp/customform-db
 sql="mariadb -uroot"
+[ -S "$data/sock" ] && sql="mariadb -uroot --socket=$data/sock"
 if ! mariadb-admin -h127.0.0.1 -P3306 --connect-timeout=2 ping >/dev/null 2>&1; then
-  data=$(mktemp -d)
+  rm -rf "$data" && mkdir -p "$data"
   mariadb-install-db --user=root --datadir="$data" >/dev/null
   mariadbd --user=root --datadir="$data" --bind-address=127.0.0.1 --port=3306 --socket="$data/sock" >"$data/log" 2>&1 &
   sql="mariadb -uroot --socket=$data/sock"
