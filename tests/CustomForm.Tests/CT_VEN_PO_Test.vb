@@ -54,16 +54,19 @@ Public Class CT_VEN_PO_Test
         Dim po As CT_VEN_PO = Open(Of CT_VEN_PO)(2)
         po.M_NEW.PerformClick()
         Assert.True(po.M_SAVE.Enabled)
+        Dim item As String = Nothing
         OnDialog(Of CT_MUL_SO)(Sub(d)
-                                   Assert.Equal("Done", d.M_PO.Text)
+                                   item = d.M_PO.Text
                                    Type(d.T_CLA, "C1", d.DGV1)
                                    d.DGV1.Rows(1).Cells(0).Value = True
                                    d.M_PO.PerformClick()
                                End Sub)
         po.M_TEMPLATE.PerformClick()
+        Assert.Equal("Done", item)
         Assert.Equal({"C1", "'SO2'"}, po.Param)
         Assert.Equal({"V1"}, po.TC.TabPages.Cast(Of TabPage).Select(Function(t) t.Name))
         Assert.Equal("Soup|Water|L|3|1.5|4.5|4.5||L1|F2|I3|SO2|1", Line(po, 0, 0))
+        Assert.Empty(Messages)
     End Sub
 
     <Fact> Sub GridEdit_SetsTotalAndOrderToTheRoundedProduct()

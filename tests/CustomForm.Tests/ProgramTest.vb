@@ -70,7 +70,8 @@ Public MustInherit Class ProgramTest
     End Function
 
     ''' <summary>
-    ''' Runs p_act on the next modal form of type T once it shows, and closes it unless p_act did.
+    ''' Runs p_act on the next modal form of type T once it shows, and closes it unless p_act did; what p_act
+    ''' throws is added to Messages.
     ''' </summary>
     Protected Sub OnDialog(Of T As Form)(ByVal p_act As Action(Of T))
         Dim tm As New Timer With {.Interval = 50}
@@ -78,8 +79,13 @@ Public MustInherit Class ProgramTest
                                 Dim d As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
                                 If d Is Nothing Then Exit Sub
                                 tm.Stop()
-                                p_act(d)
-                                If d.Visible Then d.Close()
+                                Try
+                                    p_act(d)
+                                Catch ex As Exception
+                                    Messages.Add(ex.Message)
+                                Finally
+                                    If d.Visible Then d.Close()
+                                End Try
                             End Sub
         tm.Start()
     End Sub
