@@ -76,8 +76,8 @@ Public Module CustomModule
         Return cmd
     End Function
     ''' <summary>
-    ''' Turns {field, op, value, "AND"/"OR", field, op, value...} into a WHERE text whose values
-    ''' are the parameters @P(p_first), @P(p_first + 1)...
+    ''' Turns {field, op, value, "AND"/"OR", field, op, value...} into a WHERE text; each value is added to
+    ''' p_values and named by its place there (@P0, @P1...).
     ''' </summary>
     Function MyWhere(ByVal p_cond As Object(), ByVal p_values As List(Of Object)) As String
         If p_cond Is Nothing OrElse p_cond.Length = 0 Then Return ""
@@ -112,13 +112,19 @@ Public Module CustomModule
     Function MyPairValues(ByVal p_pairs As Object()) As List(Of Object)
         Return Enumerable.Range(0, p_pairs.Length \ 2).Select(Function(i) p_pairs(i * 2 + 1)).ToList
     End Function
+    ''' <summary>
+    ''' The parameter names of p_values: "@P0, @P1...".
+    ''' </summary>
+    Function MyMarks(ByVal p_values As List(Of Object)) As String
+        Return String.Join(", ", p_values.Select(Function(v, i) "@P" & i))
+    End Function
     Function GetProcedure(ByVal p_name As String, ByVal ParamArray p_pairs As Object()) As DataSet
         Dim values = MyPairValues(p_pairs)
-        Return MyFill("CALL " & p_name & "(" & String.Join(", ", values.Select(Function(v, i) "@P" & i)) & ")", values)
+        Return MyFill("CALL " & p_name & "(" & MyMarks(values) & ")", values)
     End Function
     Function GetFunction(ByVal p_name As String, ByVal ParamArray p_pairs As Object()) As Object
         Dim values = MyPairValues(p_pairs)
-        Return MyExecute("SELECT " & p_name & "(" & String.Join(", ", values.Select(Function(v, i) "@P" & i)) & ")", values)
+        Return MyExecute("SELECT " & p_name & "(" & MyMarks(values) & ")", values)
     End Function
     Function GetTable(ByVal p_table As String, ByVal p_field As String, ByVal p_join As String, ByVal p_cond As Object(), ByVal p_group As String, ByVal p_order As String) As DataTable
         Dim values As New List(Of Object)
@@ -130,7 +136,7 @@ Public Module CustomModule
     Sub InsertTable(ByVal p_table As String, ByVal ParamArray p_pairs As Object())
         Dim values = MyPairValues(p_pairs)
         Dim fields = Enumerable.Range(0, values.Count).Select(Function(i) p_pairs(i * 2))
-        MyExecute("INSERT INTO " & p_table & " (" & String.Join(", ", fields) & ") VALUES (" & String.Join(", ", values.Select(Function(v, i) "@P" & i)) & ")", values)
+        MyExecute("INSERT INTO " & p_table & " (" & String.Join(", ", fields) & ") VALUES (" & MyMarks(values) & ")", values)
     End Sub
     Sub UpdateTable(ByVal p_table As String, ByVal p_cond As Object(), ByVal ParamArray p_pairs As Object())
         Dim values = MyPairValues(p_pairs)
