@@ -31,7 +31,7 @@ Public Class CT_VEN_PO_Test
         Return String.Join("|", Grid(p_po, p_tab).Rows(p_row).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))
     End Function
     Function Lines(ByVal p_id As String) As String()
-        Return Rows("SELECT * FROM ame_ar_so_2 WHERE var_id = '" & p_id & "' ORDER BY int_line").Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray
+        Return MyFill("SELECT * FROM ame_ar_so_2 WHERE var_id = @P0 ORDER BY int_line", {p_id}).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray
     End Function
 
     <Fact> Sub Open_FromTheMenu_IsEmptyAndReadOnly()
