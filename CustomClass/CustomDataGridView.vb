@@ -37,6 +37,17 @@ Public Class CustomDataGridView
         ' A tick counts at once, not only when the cell is left.
         If IsCurrentCellDirty AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell Then CommitEdit(DataGridViewDataErrorContexts.Commit)
     End Sub
+    Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
+        MyBase.OnCellContentClick(e)
+        ' Mono ticks the box (click or Space) without marking the cell dirty: the tick counts here.
+        If TypeOf CurrentCell Is DataGridViewCheckBoxCell Then EndEdit()
+    End Sub
+    Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
+        ' Under Mono the form's active control is the editing box, and when the box goes at the end of the edit
+        ' the focus passes to the form's first control: the grid takes it first.
+        If EditingControl IsNot Nothing AndAlso EditingControl.Focused Then Focus()
+        MyBase.OnCellValidating(e)
+    End Sub
     Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
         ' A bound row takes the value at once, so that its table (Select, Update) sees it.
         If e.RowIndex >= 0 Then TryCast(Rows(e.RowIndex).DataBoundItem, DataRowView)?.EndEdit()
@@ -45,6 +56,25 @@ Public Class CustomDataGridView
     Protected Overrides Sub OnRowPostPaint(ByVal e As DataGridViewRowPostPaintEventArgs)
         MyBase.OnRowPostPaint(e)
         If IsDisplayRowNumber Then TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString, Font, New Rectangle(e.RowBounds.Left, e.RowBounds.Top, RowHeadersWidth, e.RowBounds.Height), ForeColor)
+    End Sub
+    ''' <summary>
+    ''' Mono rebuilds the bound columns for every new DataSource; a column for the same field takes the layout
+    ''' the forms set on the one it replaces, as the kept column has it under .NET.
+    ''' </summary>
+    ReadOnly MyLayout As New Dictionary(Of String, DataGridViewColumn)
+    Protected Overrides Sub OnColumnRemoved(ByVal e As DataGridViewColumnEventArgs)
+        If e.Column.DataPropertyName <> "" Then MyLayout(e.Column.DataPropertyName) = e.Column
+        MyBase.OnColumnRemoved(e)
+    End Sub
+    Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
+        Dim old As DataGridViewColumn = Nothing
+        If MyLayout.TryGetValue(e.Column.DataPropertyName, old) Then
+            With e.Column
+                .Name = old.Name : .HeaderText = old.HeaderText : .ReadOnly = old.ReadOnly : .SortMode = old.SortMode
+                .Resizable = old.Resizable : .Width = old.Width : .AutoSizeMode = old.AutoSizeMode : .DefaultCellStyle = old.DefaultCellStyle
+            End With
+        End If
+        MyBase.OnColumnAdded(e)
     End Sub
     Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
         MyBase.OnDataBindingComplete(e)

@@ -75,6 +75,34 @@ Public Class CT_CLA_LOC_Test
         Assert.False(Form.B_REMOVE.Enabled)
     End Sub
 
+    <Fact> Sub OneTick_EnablesItsButton_AndMovesThatRow()
+        Pick("C1")
+        ContentClick(Form.DGV1, 1, 0)
+        Assert.True(Form.B_ADD.Enabled)
+        Form.B_ADD.PerformClick()
+        Assert.Equal("L1,L3", Ids(Form.DGV2))
+        ContentClick(Form.DGV2, 0, 0)
+        Assert.True(Form.B_REMOVE.Enabled)
+    End Sub
+
+    <Fact> Sub ClassPick_KeepsTheColumnLayout()
+        Pick("C1")
+        For Each grid In {Form.DGV1, Form.DGV2}
+            Assert.Equal("|True|False|50|Fill", grid.Columns(0).HeaderText & "|" & grid.Columns(1).ReadOnly & "|" & grid.Columns(2).ReadOnly & "|" & grid.Columns(0).Width & "|" & grid.Columns(2).AutoSizeMode.ToString)
+        Next
+    End Sub
+
+    <Fact> Sub DescriptionTyped_EnterKeepsIt_AndSaveStoresIt()
+        Pick("C1")
+        Form.DGV2.CurrentCell = Form.DGV2.Rows(0).Cells(2)
+        Form.DGV2.BeginEdit(True)
+        Form.DGV2.EditingControl.Text = "Stage side"
+        Form.DGV2.EditingControl.Focus()
+        Key(Form.DGV2.EditingControl, Keys.Enter)
+        Form.M_SAVE.PerformClick()
+        Assert.Equal("Stage side", Rows("SELECT var_desc FROM ame_mt_cla_loc")(0)(0))
+    End Sub
+
     <Fact> Sub Save_ReplacesTheClassLocations()
         Pick("C1")
         Form.DGV1.Rows(0).Cells(0).Value = True

@@ -65,6 +65,22 @@ Public MustInherit Class ProgramTest
         p_next.Focus()
     End Sub
 
+    ''' <summary>
+    ''' A key pressed in p_ctrl: offered to the form's key handling first, as Windows Forms does, then KeyDown.
+    ''' </summary>
+    Protected Sub Key(ByVal p_ctrl As Control, ByVal p_key As Keys)
+        Dim msg As Message = Message.Create(p_ctrl.Handle, &H100, New IntPtr(p_key), IntPtr.Zero)
+        If Not p_ctrl.PreProcessMessage(msg) Then GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p_ctrl, {New KeyEventArgs(p_key)})
+    End Sub
+
+    ''' <summary>
+    ''' A mouse click on the content (the tick box) of cell p_col of row p_row.
+    ''' </summary>
+    Protected Sub ContentClick(ByVal p_grid As DataGridView, ByVal p_row As Integer, ByVal p_col As Integer)
+        p_grid.CurrentCell = p_grid.Rows(p_row).Cells(p_col)
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p_grid, {New DataGridViewCellEventArgs(p_col, p_row)})
+    End Sub
+
     Protected Function Rows(ByVal p_sql As String) As DataRowCollection
         Return MyFill(p_sql, {}).Tables(0).Rows
     End Function
