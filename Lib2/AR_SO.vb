@@ -13,7 +13,7 @@ Public Class AR_SO
 
     Sub New()
         Name = "AR_SO" : Tag = "AR_SO" : Text = "Sale Order"
-        Size = New Size(800, 500)
+        Size = New Size(960, 500)
         Dim head As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 34}
         head.Controls.AddRange({B_N, T_ID, T_LOC, D_DATE, T_STATUS, T_DESC})
         Controls.Add(DGV1)

@@ -65,6 +65,20 @@ Public Class CT_MUL_SO_Test
         Assert.Equal("***NEW***", po.T_ID.Text)
     End Sub
 
+    <Fact> Sub TickedByClicks_EveryOrderGoesToPOByVendor()
+        Type(Form.T_CLA, "C1", Form.DGV1)
+        ContentClick(Form.DGV1, 0, 0)
+        ContentClick(Form.DGV1, 1, 0)
+        Form.M_PO.PerformClick()
+        Assert.Equal({"C1", "'SO1','SO2'"}, F.MdiChildren.OfType(Of CT_VEN_PO).Single.Param)
+    End Sub
+
+    <Fact> Sub ClassPick_OnlyTheTickColumnIsEditable()
+        Type(Form.T_CLA, "C1", Form.DGV1)
+        Assert.Equal("|50", Form.DGV1.Columns(0).HeaderText & "|" & Form.DGV1.Columns(0).Width)
+        Assert.Equal({False, True, True, True, True, True, True}, Form.DGV1.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.ReadOnly))
+    End Sub
+
     <Fact> Sub DoubleClickOrder_OpensTheSaleOrder_ReusingAnOpenOne()
         Type(Form.T_CLA, "C1", Form.DGV1)
         Form.DGV1.CurrentCell = Form.DGV1.Rows(1).Cells(1)
@@ -76,6 +90,8 @@ Public Class CT_MUL_SO_Test
         Form.DGV1_CellDoubleClick(Form.DGV1, New DataGridViewCellEventArgs(1, 0))
         Assert.Same(so, F.MdiChildren.OfType(Of Lib2.AR_SO).Single)
         Assert.Equal("SO1|Wedding", so.T_ID.Text & "|" & so.T_DESC.Text)
+        ' The remark stands on the header row, inside the window.
+        Assert.True(so.T_DESC.Top = so.T_ID.Top And so.T_DESC.Right <= so.ClientSize.Width)
     End Sub
 
     <Fact> Sub POByVendor_AndOpeningAnOrder_NeedTheirRights()
