@@ -48,7 +48,31 @@ Public Class CustomDataGridView
         If EditingControl IsNot Nothing AndAlso EditingControl.Focused Then Focus()
         MyBase.OnCellValidating(e)
     End Sub
+    ''' <summary>
+    ''' Mono sets the values of Rows.Add(values) on a row already in the grid, raising CellValueChanged for each
+    ''' cell; as under .NET, adding a row raises none.
+    ''' </summary>
+    Dim MyAdding As Boolean
+    Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection
+        Return New MyRowCollection(Me)
+    End Function
+    Class MyRowCollection
+        Inherits DataGridViewRowCollection
+        Sub New(ByVal p_grid As DataGridView)
+            MyBase.New(p_grid)
+        End Sub
+        Public Overloads Overrides Function Add(ByVal ParamArray values As Object()) As Integer
+            Dim grid As CustomDataGridView = DataGridView
+            grid.MyAdding = True
+            Try
+                Return MyBase.Add(values)
+            Finally
+                grid.MyAdding = False
+            End Try
+        End Function
+    End Class
     Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+        If MyAdding Then Exit Sub
         ' A bound row takes the value at once, so that its table (Select, Update) sees it.
         If e.RowIndex >= 0 Then TryCast(Rows(e.RowIndex).DataBoundItem, DataRowView)?.EndEdit()
         MyBase.OnCellValueChanged(e)
@@ -75,6 +99,11 @@ Public Class CustomDataGridView
             End With
         End If
         MyBase.OnColumnAdded(e)
+    End Sub
+    Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+        ' Mono rebinds a grid without DataSource too when its form first makes a BindingContext (the first list
+        ' bound in it), ending its edit and moving its current cell to the first row.
+        If DataSource IsNot Nothing Then MyBase.OnBindingContextChanged(e)
     End Sub
     Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
         MyBase.OnDataBindingComplete(e)

@@ -15,8 +15,14 @@ Public Class DIALOG
         Text = "Search"
         Controls.Add(DGV)
         AddHandler DGV.CellDoubleClick, Sub(s, e) If e.RowIndex <> -1 Then MyPick()
-        AddHandler DGV.KeyDown, Sub(s, e) If e.KeyCode = Keys.Enter Then MyPick()
     End Sub
+    ''' <summary>
+    ''' Enter picks the highlighted row before the grid can move down a row.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If keyData = Keys.Enter AndAlso Modal Then MyPick() : Return True
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
         DGV.DataSource = GetProcedure(Pro_ProcedureName, Pro_Param.SelectMany(Function(v, i) {"P" & (i + 1), v}).ToArray).Tables(0)
@@ -39,6 +45,11 @@ Public Class SHOW
         Name = "SHOW"
         FormBorderStyle = FormBorderStyle.None
         Height = 250
+    End Sub
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        ' A list opened from a grid cell's edit ends that edit, as the focus leaving the grid does under .NET.
+        TryCast(Pro_TextBox, IDataGridViewEditingControl)?.EditingControlDataGridView.EndEdit()
+        MyBase.OnLoad(e)
     End Sub
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
         If keyData = Keys.Escape Then Close() : Return True

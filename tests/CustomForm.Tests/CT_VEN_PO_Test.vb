@@ -69,6 +69,24 @@ Public Class CT_VEN_PO_Test
         Assert.Empty(Messages)
     End Sub
 
+    ''' <summary>
+    ''' PO by Vendor from the main menu, moved to a saved order of one line for V1 and three for V2.
+    ''' </summary>
+    Function SplitOrder() As CT_VEN_PO
+        MyExecute("INSERT INTO ame_ar_so_1 (var_id, var_claid, var_status, dat_date) VALUES ('PX1', 'C1', 'Open', '2026-12-05');
+            INSERT INTO ame_ar_so_2 VALUES ('PX1', 1, 'V1', 'L1', 'F1', 'I1', 'KG', 10, 0.25, 2.5, 'SO1', 1), ('PX1', 2, 'V2', 'L1', 'F1', 'I2', 'PCS', 10, 2, 20, 'SO1', 1),
+            ('PX1', 3, 'V2', 'L1', 'F2', 'I2', 'PCS', 3, 2, 6, 'SO2', 1), ('PX1', 4, 'V2', 'L1', 'F2', 'I2', 'PCS', 5, 0.333, 1.665, 'SO2', 1);", {})
+        Dim po As CT_VEN_PO = Open(Of CT_VEN_PO)(2)
+        po.B_N.PerformClick()
+        Return po
+    End Function
+
+    <Fact> Sub Move_ShowsEveryLineAsSaved_InItsVendorTab()
+        Dim po As CT_VEN_PO = SplitOrder()
+        Assert.Equal("Soup|Egg|PCS|5|0.333|1.665|1.665||L1|F2|I2|SO2|1", Line(po, 1, 2))
+        Assert.Empty(Messages)
+    End Sub
+
     <Fact> Sub GridEdit_SetsTotalAndOrderToTheRoundedProduct()
         Dim po As CT_VEN_PO = FromSaleOrders("SO1")
         Dim row As DataGridViewRow = Grid(po, 0).Rows(0)
@@ -112,6 +130,21 @@ Public Class CT_VEN_PO_Test
         po.OnKeyDownCell(g.EditingControl, New KeyEventArgs(Keys.F12))
         Assert.Equal(g.RowCount - 1, g.CurrentCell.RowIndex)
         Assert.Empty(Messages)
+    End Sub
+
+    <Fact> Sub F12_AfterTyping_TheRowHoldsThePick()
+        Dim po As CT_VEN_PO = SplitOrder()
+        po.TC.SelectedIndex = 1
+        Dim g As CustomDataGridView = Grid(po, 1)
+        g.Focus()
+        g.CurrentCell = g.Rows(2).Cells("Name of Food")
+        g.BeginEdit(True)
+        g.EditingControl.Text = "Fri"
+        g.EditingControl.Focus()
+        Key(g.EditingControl, Keys.F12)
+        ' The next cell the user goes to.
+        g.CurrentCell = g.Rows(0).Cells(0)
+        Assert.Equal("Fried Rice|F1", g.Rows(2).Cells("Name of Food").Value & "|" & g.Rows(2).Cells("Assembly ID").Value)
     End Sub
 
     <Fact> Sub Save_InsertsANumberedOrder_ThenUpdatesIt()
@@ -181,6 +214,14 @@ Public Class CT_VEN_PO_Test
         PickInDialog(2)
         po.B_ID.PerformClick()
         Assert.Equal("PV3|three", po.T_ID.Text & "|" & po.T_DESC.Text)
+        ' Enter takes the highlighted row.
+        po.T_ID.Text = ""
+        OnDialog(Of DIALOG)(Sub(d)
+                                d.DGV.CurrentCell = d.DGV.Rows(1).Cells(0)
+                                Key(d.DGV, Keys.Enter)
+                            End Sub)
+        po.B_ID.PerformClick()
+        Assert.Equal("PV2", po.T_ID.Text)
     End Sub
 
     <Fact> Sub Delete_AfterYes_MarksTheOrderDeletedAndReadOnly()
