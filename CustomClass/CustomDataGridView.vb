@@ -32,14 +32,9 @@ Public Class CustomDataGridView
         e.Control.Tag = CurrentCell.OwningColumn.Name
         MyBase.OnEditingControlShowing(e)
     End Sub
-    Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
-        MyBase.OnCurrentCellDirtyStateChanged(e)
-        ' A tick counts at once, not only when the cell is left.
-        If IsCurrentCellDirty AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell Then CommitEdit(DataGridViewDataErrorContexts.Commit)
-    End Sub
     Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
         MyBase.OnCellContentClick(e)
-        ' Mono ticks the box (click or Space) without marking the cell dirty: the tick counts here.
+        ' A tick (click or Space) counts at once, not only when the cell is left; Mono marks no cell dirty for it.
         If TypeOf CurrentCell Is DataGridViewCheckBoxCell Then EndEdit()
     End Sub
     Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
