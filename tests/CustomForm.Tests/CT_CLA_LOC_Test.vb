@@ -94,11 +94,7 @@ Public Class CT_CLA_LOC_Test
 
     <Fact> Sub DescriptionTyped_EnterKeepsIt_AndSaveStoresIt()
         Pick("C1")
-        Form.DGV2.CurrentCell = Form.DGV2.Rows(0).Cells(2)
-        Form.DGV2.BeginEdit(True)
-        Form.DGV2.EditingControl.Text = "Stage side"
-        Form.DGV2.EditingControl.Focus()
-        Key(Form.DGV2.EditingControl, Keys.Enter)
+        TypeInCell(Form.DGV2.Rows(0).Cells(2), "Stage side", Keys.Enter)
         Form.M_SAVE.PerformClick()
         Assert.Equal("Stage side", Rows("SELECT var_desc FROM ame_mt_cla_loc")(0)(0))
     End Sub

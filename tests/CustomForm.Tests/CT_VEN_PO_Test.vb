@@ -136,12 +136,7 @@ Public Class CT_VEN_PO_Test
         Dim po As CT_VEN_PO = SplitOrder()
         po.TC.SelectedIndex = 1
         Dim g As CustomDataGridView = Grid(po, 1)
-        g.Focus()
-        g.CurrentCell = g.Rows(2).Cells("Name of Food")
-        g.BeginEdit(True)
-        g.EditingControl.Text = "Fri"
-        g.EditingControl.Focus()
-        Key(g.EditingControl, Keys.F12)
+        TypeInCell(g.Rows(2).Cells("Name of Food"), "Fri", Keys.F12)
         ' The next cell the user goes to.
         g.CurrentCell = g.Rows(0).Cells(0)
         Assert.Equal("Fried Rice|F1", g.Rows(2).Cells("Name of Food").Value & "|" & g.Rows(2).Cells("Assembly ID").Value)

@@ -74,6 +74,19 @@ Public MustInherit Class ProgramTest
     End Sub
 
     ''' <summary>
+    ''' Types p_text into p_cell as a person does (the grid, then the cell's edit box, has the focus) and presses p_key.
+    ''' </summary>
+    Protected Sub TypeInCell(ByVal p_cell As DataGridViewCell, ByVal p_text As String, ByVal p_key As Keys)
+        Dim grid As DataGridView = p_cell.DataGridView
+        grid.Focus()
+        grid.CurrentCell = p_cell
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = p_text
+        grid.EditingControl.Focus()
+        Key(grid.EditingControl, p_key)
+    End Sub
+
+    ''' <summary>
     ''' A mouse click on the content (the tick box) of cell p_col of row p_row.
     ''' </summary>
     Protected Sub ContentClick(ByVal p_grid As DataGridView, ByVal p_row As Integer, ByVal p_col As Integer)
