@@ -149,6 +149,25 @@ Public Module CustomModule
         MyExecute("DELETE FROM " & p_table & MyWhere(p_cond, values), values)
     End Sub
     ''' <summary>
+    ''' DeleteTable, then p_da.Update(p_rows), in one transaction on p_da's connection: when the update fails, the
+    ''' deleted rows stay and the error is thrown on.
+    ''' </summary>
+    Sub DeleteTableAndUpdate(ByVal p_da As MySqlDataAdapter, ByVal p_rows As DataTable, ByVal p_table As String, ByVal ParamArray p_cond As Object())
+        Dim values As New List(Of Object)
+        Using cmd = MyCommand("DELETE FROM " & p_table & MyWhere(p_cond, values), values)
+            cmd.Connection = p_da.SelectCommand.Connection
+            cmd.Connection.Open()
+            Try
+                cmd.Transaction = cmd.Connection.BeginTransaction
+                cmd.ExecuteNonQuery()
+                p_da.Update(p_rows)
+                cmd.Transaction.Commit()
+            Finally
+                cmd.Connection.Close()
+            End Try
+        End Using
+    End Sub
+    ''' <summary>
     ''' True when a row matches p_cond; with p_message an "already exists" message names p_text(0) and p_text(1).
     ''' </summary>
     Function Exist(ByVal p_table As String, ByVal p_field As String, ByVal p_cond As Object(), ByVal p_text As String(), ByVal p_message As Boolean) As Boolean

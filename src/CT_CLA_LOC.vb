@@ -134,13 +134,18 @@ Public Class CT_CLA_LOC
             ' column 2 passed through NullOK. These rows are in Added state, so Update issues
             ' inserts for them.
             DGV2.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) Ds.Tables(0).Rows.Add(Param(0), r.Cells(1).Value, NullOK(r.Cells(2).Value)))
-            ' Existing links for the class are deleted before the inserts, so saving replaces the
-            ' whole list. An empty DGV2 leaves the class with no locations.
-            DeleteTable("ame_mt_cla_loc", "var_claid", "=", Param(0))
             ' The command builder must exist before Update so the adapter has an insert command to
             ' run.
             Dim Cb As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
-            Da(0).Update(Ds.Tables(0))
+            ' Existing links for the class are deleted before the inserts, so saving replaces the
+            ' whole list. An empty DGV2 leaves the class with no locations. When the inserts fail,
+            ' the old links stay.
+            Try
+                DeleteTableAndUpdate(Da(0), Ds.Tables(0), "ame_mt_cla_loc", "var_claid", "=", Param(0))
+            Catch ex As Exception
+                Loading_Message(MSG_TYPE.Critical_Error, MSG_KEY.Err_0_NR_1, ex.Message)
+                Exit Sub
+            End Try
 
             Loading_Message(MSG_TYPE.Success, MSG_KEY.Success_Save)
             Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -216,6 +221,7 @@ Public Class CT_CLA_LOC
                         Param(0) = row_Prt.Cells(0).Value
                         MyLoadData("CT-CLA-LOC-REFRESH")
                     End If
+                    .Dispose()
                 End With
             End If
         Catch ex As Exception

@@ -166,6 +166,7 @@ Public Class CT_MUL_SO
                             MyLoadData("AR-SO-REFRESH")
                         End With
                     End If
+                    .Dispose()
                 End With
             End If
         Catch ex As Exception

@@ -75,13 +75,13 @@ Public Class CT_VEN_PO
                                                                                                                                                    iline += 1
                                                                                                                                                End Sub)
                                                     End Sub)
-        ' All stored detail rows for this order are deleted before the rebuilt set is written, so
-        ' a save replaces the lines rather than merging with them.
-        DeleteTable("ame_ar_so_2", "var_id", "=", p_num)
         ' The command builder has to exist before Update so the adapter has insert commands for
         ' the new rows.
         Dim MysqlBd As New MySql.Data.MySqlClient.MySqlCommandBuilder(Da(0))
-        Da(0).Update(Ds.Tables(0))
+        ' All stored detail rows for this order are deleted before the rebuilt set is written, so
+        ' a save replaces the lines rather than merging with them; when the writing fails, the
+        ' stored lines stay.
+        DeleteTableAndUpdate(Da(0), Ds.Tables(0), "ame_ar_so_2", "var_id", "=", p_num)
     End Sub
 
     Function MyAllow() As Boolean
@@ -257,7 +257,9 @@ Public Class CT_VEN_PO
     Sub MyPOByVendor(ByVal P1 As String, ByVal P3 As String)
         Try
             Dim DGV_NEW As CustomDataGridView
-            ' Tabs are rebuilt from scratch on every load; an empty result leaves no tabs.
+            ' Tabs are rebuilt from scratch on every load; an empty result leaves no tabs. The old
+            ' tabs and their grids are disposed.
+            TC.Controls.Cast(Of Control).ToList.ForEach(Sub(T) T.Dispose())
             TC.Controls.Clear()
             Dim PO_DT As DataTable = GetProcedure("AME_PRO_LOAD_DETAIL", "P1", P1, "P2", "", "P3", P3).Tables(0)
             ' Detail rows are grouped by vendor id and name, and each vendor gets its own tab and

@@ -124,6 +124,14 @@ Public Class CT_CLA_LOC_Test
         Assert.Equal(1, Rows("SELECT * FROM ame_mt_cla_loc").Count)
     End Sub
 
+    <Fact> Sub Save_DatabaseError_KeepsTheClassLocations()
+        Pick("C1")
+        MyExecute("CREATE TRIGGER ame_fail BEFORE INSERT ON ame_mt_cla_loc FOR EACH ROW SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Disk full'", {})
+        Form.M_SAVE.PerformClick()
+        Assert.Equal({"Disk full"}, Messages)
+        Assert.Equal(1, Rows("SELECT * FROM ame_mt_cla_loc").Count)
+    End Sub
+
     <Fact> Sub Close_ClosesTheScreen()
         Form.M_CLOSE.PerformClick()
         Assert.True(Form.IsDisposed)

@@ -158,6 +158,10 @@ Public Class CT_VEN_PO_Test
         Assert.Equal("Second|ADMIN", Rows("SELECT CONCAT_WS('|', var_desc, var_modify) FROM ame_ar_so_1")(0)(0))
         Assert.Equal({"JOB|Add|PV00001|ADMIN", "JOB|Edit|PV00001|ADMIN"}, Rows("SELECT CONCAT_WS('|', var_module, var_action, var_docid, var_userid) FROM ame_sys_log ORDER BY int_id").Cast(Of DataRow).Select(Function(r) r(0)))
         Assert.Equal({"The po by vendor PV00001 has been saved.", "The po by vendor PV00001 has been updated."}, Messages)
+        ' A failed write keeps the stored lines.
+        MyExecute("CREATE TRIGGER ame_fail BEFORE INSERT ON ame_ar_so_2 FOR EACH ROW SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Disk full'", {})
+        po.M_SAVE.PerformClick()
+        Assert.Equal(3, Lines("PV00001").Length)
     End Sub
 
     <Fact> Sub Save_KeepsATypedId_AndRefusesOneThatExists()
