@@ -144,13 +144,9 @@ Public Module CustomModule
         Dim sql As String = "UPDATE " & p_table & " SET " & String.Join(", ", sets)
         MyExecute(sql & MyWhere(p_cond, values), values)
     End Sub
-    Sub DeleteTable(ByVal p_table As String, ByVal ParamArray p_cond As Object())
-        Dim values As New List(Of Object)
-        MyExecute("DELETE FROM " & p_table & MyWhere(p_cond, values), values)
-    End Sub
     ''' <summary>
-    ''' DeleteTable, then p_da.Update(p_rows), in one transaction on p_da's connection: when the update fails, the
-    ''' deleted rows stay and the error is thrown on.
+    ''' Deletes the rows of p_table that match p_cond, then runs p_da.Update(p_rows), in one transaction on p_da's
+    ''' connection: when the update fails, the deleted rows stay and the error is thrown on.
     ''' </summary>
     Sub DeleteTableAndUpdate(ByVal p_da As MySqlDataAdapter, ByVal p_rows As DataTable, ByVal p_table As String, ByVal ParamArray p_cond As Object())
         Dim values As New List(Of Object)
