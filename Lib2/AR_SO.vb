@@ -1,7 +1,7 @@
 Imports CustomClass
 
 ''' <summary>
-''' The sale order screen: B_N shows the order at ARR_INDEX(13) of ame_ar_so, its header and its lines.
+''' The sale order screen: B_N shows the order at ARR_INDEX(OFFSET.AR_SO) of ame_ar_so, its header and its lines.
 ''' </summary>
 Public Class AR_SO
     Inherits Form

@@ -65,7 +65,7 @@ Public Class CT_MUL_SO
                                                                                                                          End Sub)
             End With
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.Critical_Error, MSG_KEY.Err_0_NR_1, ex.Message)
         End Try
     End Sub
     Sub MyRefresh()
@@ -122,7 +122,7 @@ Public Class CT_MUL_SO
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Else
                 ' A True result from MyPermission stops the action here.
-                If MyPermission(0, Permission.[New], "CT_VEN_PO") = True Then
+                If MyPermission(FrmRep.Frm, Permission.[New], "CT_VEN_PO") = True Then
                     Exit Sub
                 End If
                 ' Any open CT_VEN_PO is closed and disposed, so the new one starts from these
@@ -170,7 +170,7 @@ Public Class CT_MUL_SO
                 End With
             End If
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.Critical_Error, MSG_KEY.Err_0_NR_1, ex.Message)
 
         End Try
     End Sub
@@ -208,7 +208,7 @@ Public Class CT_MUL_SO
                     Select Case .DGV.RowCount
                         Case 0
                             .Close()
-                            Loading_Message(3, 12)
+                            Loading_Message(MSG_TYPE.Warning, MSG_KEY.Err_No_Record)
                         Case 1
                             DoubleClick_KeyPress(dgv)
                     End Select
@@ -216,7 +216,7 @@ Public Class CT_MUL_SO
                 KeyEnteyPress = False
             End If
         Catch ex As Exception
-            Loading_Message(0, 9, ex.Message)
+            Loading_Message(MSG_TYPE.Critical_Error, MSG_KEY.Err_0_NR_1, ex.Message)
         End Try
     End Sub
 
@@ -240,7 +240,7 @@ Public Class CT_MUL_SO
 
     Sub DGV1_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV1.CellDoubleClick
         If e.RowIndex <> -1 Then
-            If MyPermission(0, Permission.Ability, "AR_SO") = True Then Exit Sub
+            If MyPermission(FrmRep.Frm, Permission.Ability, "AR_SO") = True Then Exit Sub
             Dim childForm As Form = GetChild("AR_SO", "AR_SO")
             Dim soForm As AR_SO
             If IsNothing(childForm) Then
@@ -254,7 +254,7 @@ Public Class CT_MUL_SO
                 .Show()
                 ' The row comes from the current cell, not from e.RowIndex. Its order number is
                 ' looked up before B_N is clicked.
-                ARR_INDEX(13) = INDEX_NUM("ame_ar_so", NullOK(DGV1.Rows(DGV1.CurrentCell.RowIndex).Cells(1).Value), "")
+                ARR_INDEX(OFFSET.AR_SO) = INDEX_NUM("ame_ar_so", NullOK(DGV1.Rows(DGV1.CurrentCell.RowIndex).Cells(1).Value), "")
                 .B_N.PerformClick()
             End With
         End If

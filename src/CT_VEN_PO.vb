@@ -96,7 +96,7 @@ Public Class CT_VEN_PO
         T_ID.Text = "***NEW***"
         M_SAVE.Tag = ""
         M_ATTACH.Image = Nothing
-        ARR_INDEX(47) = -1
+        ARR_INDEX(OFFSET.PO_BY_VENDOR) = -1
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH)
     End Sub
 
@@ -151,7 +151,7 @@ Public Class CT_VEN_PO
             End If
             ' The position is set to the saved order, and the pagination handler then reloads
             ' header, tabs and menu state from the database.
-            ARR_INDEX(47) = INDEX_NUM("ame_ar_so_1", P_ID, "")
+            ARR_INDEX(OFFSET.PO_BY_VENDOR) = INDEX_NUM("ame_ar_so_1", P_ID, "")
             B_N.PerformClick()
 
         Catch ex As Exception
@@ -170,7 +170,7 @@ Public Class CT_VEN_PO
                     UpdateTable("ame_ar_so_1", New Object() {"var_id", "=", T_ID.Text.Trim}, "var_status", "Deleted", "var_modify", UID, "dat_modify", Now)
                     MyLog(ModuleType.JOB, ActionType.Delete, T_ID.Text.Trim)
                     Loading_Message(MSG_TYPE.Save, MSG_KEY.Delete, "po by vendor", T_ID.Text.Trim)
-                    ARR_INDEX(47) = INDEX_NUM("ame_ar_so_1", T_ID.Text.Trim, "")
+                    ARR_INDEX(OFFSET.PO_BY_VENDOR) = INDEX_NUM("ame_ar_so_1", T_ID.Text.Trim, "")
                     B_N.PerformClick()
                 End If
             End If
@@ -189,7 +189,7 @@ Public Class CT_VEN_PO
         ' the next save inserts a new order with these lines.
         T_ID.Text = "***NEW***"
         M_SAVE.Tag = ""
-        ARR_INDEX(47) = -1
+        ARR_INDEX(OFFSET.PO_BY_VENDOR) = -1
         MyEnable(True)
         EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH)
     End Sub
@@ -202,7 +202,7 @@ Public Class CT_VEN_PO
             .Pro_Param.Add("")
             If .ShowDialog() = DialogResult.OK Then
                 Dim DR = CType(.dgv, CustomDataGridView).SelectedRows(0)
-                ARR_INDEX(47) = INDEX_NUM("ame_ar_so_1", DR.Cells(0).Value, "")
+                ARR_INDEX(OFFSET.PO_BY_VENDOR) = INDEX_NUM("ame_ar_so_1", DR.Cells(0).Value, "")
                 B_N.PerformClick()
                 ' After the chosen order is loaded, the id that was shown before is restored. If
                 ' it exists, saving overwrites it with the copied lines; otherwise a new order is
@@ -215,7 +215,7 @@ Public Class CT_VEN_PO
                     M_SAVE.Tag = ""
                 End If
                 ClearCtrl(New Control() {L_STATUS}, True)
-                ARR_INDEX(47) = -1
+                ARR_INDEX(OFFSET.PO_BY_VENDOR) = -1
                 MyEnable(True)
                 EnableCtrl(False, M_DELETE, M_PRINT, M_COPY_1, M_ATTACH)
             End If
@@ -424,7 +424,7 @@ Public Class CT_VEN_PO
                     .Pro_Param.Add(T_ID.Text.Trim)
                     If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                         Dim DR = CType(.dgv, CustomDataGridView).SelectedRows(0)
-                        ARR_INDEX(47) = INDEX_NUM("ame_ar_so_1", DR.Cells(0).Value, "")
+                        ARR_INDEX(OFFSET.PO_BY_VENDOR) = INDEX_NUM("ame_ar_so_1", DR.Cells(0).Value, "")
                         B_N.PerformClick()
                     End If
                 End With
@@ -486,7 +486,7 @@ Public Class CT_VEN_PO
 
     Sub MyShow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles T_ID.KeyPress
         Try
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = Chr(Keys.Enter) Then
                 Dim _Left As Integer = sender.Left
                 ' The list opens just below T_ID and stretches to the right edge of D_DATE.
                 Dim temp_Dialog As New SHOW With {.TopLevel = False, .Pro_TextBox = CType(sender, TextBox), .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right, .Location = New System.Drawing.Point(_Left, sender.Bottom - 1), .Width = D_DATE.Right - _Left}
@@ -637,7 +637,7 @@ Public Class CT_VEN_PO
             Dim dr As DataGridViewRow = DGV.SelectedRows(0)
             Select Case CTRL
                 Case CTRL_KEYPRESS.T_ID
-                    ARR_INDEX(47) = INDEX_NUM("ame_ar_so_1", dr.Cells(0).Value, "")
+                    ARR_INDEX(OFFSET.PO_BY_VENDOR) = INDEX_NUM("ame_ar_so_1", dr.Cells(0).Value, "")
                     B_N.PerformClick()
                 Case CTRL_KEYPRESS.T_ASS
                     Dim DGV_BODY As CustomDataGridView = TryCast(TC.SelectedTab.Controls(0), CustomDataGridView)
