@@ -12,7 +12,7 @@ Public Class CT_CLA_LOC
     Dim CTRL As CTRL_KEYPRESS
 #End Region
 #Region "Temporary Variable"
-    Dim KeyEnteyPress As Boolean
+    Dim KeyEnterPress As Boolean
     Property Param As New List(Of Object)
     Dim Da() As MySql.Data.MySqlClient.MySqlDataAdapter
     Dim Ds As DataSet
@@ -113,7 +113,7 @@ Public Class CT_CLA_LOC
     End Sub
 #End Region
 #Region "Form/Control"
-    Sub MT_EMP_ZONE_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Sub CT_CLA_LOC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Da = MySqlDataAdapter({"ame_mt_cla_loc"}, "MT_CLA_LOC", New String() {}, Ds)
         MyIcon(Me)
         Me.Top = 0
@@ -194,7 +194,7 @@ Public Class CT_CLA_LOC
     Sub T_CLA_Leave(sender As Object, e As EventArgs) Handles T_CLA.Leave
         ' Skipped while the Enter popup is open, because its grid takes focus and the popup does
         ' the loading itself.
-        If KeyEnteyPress = False And T_CLA.TextLength > 0 Then
+        If KeyEnterPress = False And T_CLA.TextLength > 0 Then
             MyRefresh()
         End If
     End Sub
@@ -231,7 +231,7 @@ Public Class CT_CLA_LOC
     Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_CLA.KeyPress
         Try
             If e.KeyChar = Chr(Keys.Enter) Then
-                KeyEnteyPress = True
+                KeyEnterPress = True
                 Dim loct As Integer = sender.Left
                 Dim ls_show As New SHOW
                 With ls_show
@@ -270,7 +270,7 @@ Public Class CT_CLA_LOC
                 End With
                 ' Reset only after the popup has taken focus, so the Leave caused by that focus
                 ' change is ignored.
-                KeyEnteyPress = False
+                KeyEnterPress = False
             End If
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Critical_Error, MSG_KEY.Err_0_NR_1, ex.Message)

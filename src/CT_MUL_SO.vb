@@ -84,13 +84,13 @@ Public Class CT_MUL_SO
         Param(0) = T_CLA.Text.Trim
         MyLoadData("AR-SO-REFRESH")
     End Sub
-    Sub MT_EMP_ZONE_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Sub CT_MUL_SO_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         MyIcon(Me)
         Top = 0
         MyLoadData("AR-SO-LOAD")
     End Sub
 
-    Sub M_SAVE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_PO.Click, M_CLOSE.Click, M_PRINT.Click
+    Sub MyMenu_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_PO.Click, M_CLOSE.Click, M_PRINT.Click
         If sender Is M_PRINT Then
             DGV1.EndEdit()
             ' The remarks are saved to the class before the report opens. This save happens even
@@ -180,7 +180,7 @@ Public Class CT_MUL_SO
             If e.KeyChar = ChrW(Keys.Enter) Then
                 ' While the lookup popup is open, focus leaves T_CLA. This flag keeps T_CLA_Leave
                 ' from running MyRefresh in the meantime.
-                KeyEnteyPress = True
+                KeyEnterPress = True
                 Dim xLeft As Integer = sender.Left
                 Dim frmShow As New SHOW With {
                     .TopLevel = False,
@@ -213,17 +213,17 @@ Public Class CT_MUL_SO
                             DoubleClick_KeyPress(dgv)
                     End Select
                 End With
-                KeyEnteyPress = False
+                KeyEnterPress = False
             End If
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Critical_Error, MSG_KEY.Err_0_NR_1, ex.Message)
         End Try
     End Sub
 
-    Dim KeyEnteyPress As Boolean
+    Dim KeyEnterPress As Boolean
     Sub T_CLA_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles T_CLA.Leave
         ' A refresh on leave only runs for typed text, not during the Enter lookup.
-        If Not KeyEnteyPress And T_CLA.TextLength > 0 Then
+        If Not KeyEnterPress And T_CLA.TextLength > 0 Then
             MyRefresh()
         End If
 

@@ -29,7 +29,7 @@ Public Class CT_VEN_PO
 
     End Sub
 
-    Sub JC_JOB_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Sub CT_VEN_PO_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MyIcon(Me)
         If Param.Count = 0 Then
             Param.Add("")
@@ -408,9 +408,9 @@ Public Class CT_VEN_PO
                 Dim DR As DataGridViewRow = GRD.Rows(e.RowIndex)
                 ' Each factor is rounded, then the product is rounded again, e.g. 12 tables × 2.5
                 ' per table = 30.
-                Dim P_QTY_PER_TAB As Double = ToDouble(ToDouble(DR.Cells(3).Value, P_DEC_QTY_FUN) * ToDouble(DR.Cells(4).Value, P_DEC_QTY_FUN), P_DEC_QTY_FUN)
-                DR.Cells(5).Value = P_QTY_PER_TAB
-                DR.Cells(6).Value = P_QTY_PER_TAB
+                Dim P_QTY_TOTAL As Double = ToDouble(ToDouble(DR.Cells(3).Value, P_DEC_QTY_FUN) * ToDouble(DR.Cells(4).Value, P_DEC_QTY_FUN), P_DEC_QTY_FUN)
+                DR.Cells(5).Value = P_QTY_TOTAL
+                DR.Cells(6).Value = P_QTY_TOTAL
             End If
         End If
     End Sub
