@@ -212,8 +212,7 @@ Public Class CT_CLA_LOC
                     .Pro_Param.Add(T_CLA.Text.Trim)
                     .Pro_Param.Add("TRUE")
                     .ShowDialog()
-                    Dim LI_DIALOG As DialogResult = .DialogResult
-                    If LI_DIALOG = Windows.Forms.DialogResult.OK Then
+                    If .DialogResult = Windows.Forms.DialogResult.OK Then
                         ' Assumes the dialog returns OK only with a row selected.
                         Dim row_Prt As DataGridViewRow = .DGV.SelectedRows(0)
                         T_CLA.Text = row_Prt.Cells(0).Value 'id

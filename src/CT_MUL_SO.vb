@@ -24,7 +24,7 @@ Public Class CT_MUL_SO
                 table.Rows.Clear()
                 table.Columns(0).DataType = GetType(Boolean)
                 ' ImportRow converts each column 0 value into the new Boolean type.
-                Call (From dr As DataRow In dsa.Tables(0).Rows.Cast(Of DataRow)()).ToList.ForEach(Sub(ByVal dr As DataRow)
+                Call (From dr As DataRow In dsa.Tables(0).Rows).ToList.ForEach(Sub(ByVal dr As DataRow)
                                                                                                       table.ImportRow(dr)
                                                                                                   End Sub)
                 DGV1.DataSource = table
@@ -50,7 +50,7 @@ Public Class CT_MUL_SO
                     .DGV1.Columns(0).Resizable = DataGridViewTriState.[False]
                     ' Every column except the tick column is read-only, so ticking is the only
                     ' edit the grid allows.
-                    Call (From r As DataGridViewColumn In DGV1.Columns.Cast(Of DataGridViewColumn)() Where r.Index > 0 Select r).ToList.ForEach(Sub(ByVal r As DataGridViewColumn)
+                    Call (From r As DataGridViewColumn In DGV1.Columns Where r.Index > 0 Select r).ToList.ForEach(Sub(ByVal r As DataGridViewColumn)
                                                                                                                                                     r.ReadOnly = True
                                                                                                                                                     DGV1.AutoResizeColumn(r.Index)
                                                                                                                                                 End Sub)
@@ -60,7 +60,7 @@ Public Class CT_MUL_SO
 
                 End If
                 ' Unticks the CheckBox controls hosted in the grid after every reload.
-                Call (From c As Control In DGV1.Controls.Cast(Of Control)() Where TypeOf (c) Is CheckBox).ToList.ForEach(Sub(ByVal c As Control)
+                Call (From c As Control In DGV1.Controls Where TypeOf c Is CheckBox).ToList.ForEach(Sub(ByVal c As Control)
                                                                                                                              TryCast(c, CheckBox).Checked = False
                                                                                                                          End Sub)
             End With
@@ -103,7 +103,7 @@ Public Class CT_MUL_SO
                     Exit Sub
                 End If
                 ' Column 0 is the tick and column 1 the sale order number.
-                Dim list As List(Of String) = (From r As DataGridViewRow In DGV1.Rows.Cast(Of DataGridViewRow)() Where ToBoolean(r.Cells(0).Value) Select NullOK(r.Cells(1).Value)).ToList
+                Dim list As List(Of String) = (From r As DataGridViewRow In DGV1.Rows Where ToBoolean(r.Cells(0).Value) Select NullOK(r.Cells(1).Value)).ToList
 
                 .Value.Add(T_CLA.Text.Trim)
                 ' Joined without outer quotes, so orders A and B give A','B, and no ticks give an
@@ -136,7 +136,7 @@ Public Class CT_MUL_SO
                 With poForm
                     .MyNew()
                     .Param.Add(T_CLA.Text.Trim)
-                    .Param.Add("'" & String.Join("','", (From r As DataGridViewRow In DGV1.Rows.Cast(Of DataGridViewRow)() Where ToBoolean(r.Cells(0).Value) Select NullOK(r.Cells(1).Value)).ToList) & "'")
+                    .Param.Add("'" & String.Join("','", (From r As DataGridViewRow In DGV1.Rows Where ToBoolean(r.Cells(0).Value) Select NullOK(r.Cells(1).Value)).ToList) & "'")
                     .BringToFront()
                     .MdiParent = F
                     .Show()

@@ -1,7 +1,5 @@
 Imports CustomClass
 Imports CustomClass.CustomModule
-Imports MT.MT_UPLOAD
-Imports System.Windows.Forms
 
 Public Class CT_VEN_PO
     Sub New()
@@ -201,7 +199,7 @@ Public Class CT_VEN_PO
             .Pro_ProcedureName = "AME_PRO_DIALOG_CT_VEN_PO"
             .Pro_Param.Add("")
             If .ShowDialog() = DialogResult.OK Then
-                Dim DR = CType(.dgv, CustomDataGridView).SelectedRows(0)
+                Dim DR = .dgv.SelectedRows(0)
                 ARR_INDEX(OFFSET.PO_BY_VENDOR) = INDEX_NUM("ame_ar_so_1", DR.Cells(0).Value, "")
                 B_N.PerformClick()
                 ' After the chosen order is loaded, the id that was shown before is restored. If
@@ -240,9 +238,8 @@ Public Class CT_VEN_PO
             MyPOByVendor("CT-VEN-PO-PAGINATION", p_num)
             M_SAVE.Tag = "SAVE"
             If Not IsNothing(BTN_GRID) Then BTN_GRID.Visible = False
-            Dim _Status As String = L_STATUS.Text.ToUpper
             ' Orders with status Deleted are shown read-only.
-            If _Status = "DELETED" Then
+            If L_STATUS.Text.ToUpper = "DELETED" Then
                 MyEnable(False)
             Else
                 MyEnable(True)
@@ -266,8 +263,6 @@ Public Class CT_VEN_PO
             ' grid.
             Dim Query = PO_DT.Rows.Cast(Of DataRow)().GroupBy(Function(r) New With {Key .VendID = r("var_venid"), Key .VendName = r("var_ven_name")}) _
                         .Select(Function(r) New With {.VendID = r.Key.VendID, .VendName = r.Key.VendName})
-            Dim ROW_STYLE As New DataGridViewCellStyle With {.Font = New Font("Khmer OS", 8.25, FontStyle.Regular), .Alignment = DataGridViewContentAlignment.MiddleLeft}
-            Dim HEADER_STYLE_CENTER As New DataGridViewCellStyle With {.Font = New Font("Segoe UI", 8.25, FontStyle.Regular), .Alignment = DataGridViewContentAlignment.MiddleCenter}
             Dim GRAND_STYLE As New DataGridViewCellStyle With {.Font = New Font("Segoe UI", 9, FontStyle.Regular), .Alignment = DataGridViewContentAlignment.MiddleCenter}
 
             Dim IMG_ADD As Image = Image.FromFile(IO.Path.Combine(Application.StartupPath, "File", "IMG", "Search.png"))
@@ -423,7 +418,7 @@ Public Class CT_VEN_PO
                     .Pro_ProcedureName = "AME_PRO_DIALOG_CT_VEN_PO"
                     .Pro_Param.Add(T_ID.Text.Trim)
                     If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                        Dim DR = CType(.dgv, CustomDataGridView).SelectedRows(0)
+                        Dim DR = .dgv.SelectedRows(0)
                         ARR_INDEX(OFFSET.PO_BY_VENDOR) = INDEX_NUM("ame_ar_so_1", DR.Cells(0).Value, "")
                         B_N.PerformClick()
                     End If
@@ -444,7 +439,7 @@ Public Class CT_VEN_PO
                             .Pro_Param.Add("TRUE")
                             .Pro_Param.Add("FALSE;IA")
                             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                                Dim dr2 As DataGridViewRow = CType(.dgv, CustomDataGridView).SelectedRows(0)
+                                Dim dr2 As DataGridViewRow = .dgv.SelectedRows(0)
                                 DR.Cells("Assembly ID").Value = dr2.Cells(0).Value
                                 DR.Cells("Name of Food").Value = dr2.Cells(1).Value
                             End If
@@ -457,7 +452,7 @@ Public Class CT_VEN_PO
                             .Pro_Param.Add("TRUE")
                             .Pro_Param.Add("FALSE;IP_NIP")
                             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                                Dim dr2 As DataGridViewRow = CType(.dgv, CustomDataGridView).SelectedRows(0)
+                                Dim dr2 As DataGridViewRow = .dgv.SelectedRows(0)
                                 DR.Cells("Item ID").Value = dr2.Cells(0).Value
                                 DR.Cells("Item Name").Value = dr2.Cells(1).Value
                                 ' Choosing an item also sets the row's unit to the item's unit.
@@ -472,7 +467,7 @@ Public Class CT_VEN_PO
                             ' The unit lookup is narrowed to the current row's item.
                             .Pro_Param.Add(NullOK(DR.Cells("Item ID").Value))
                             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                                Dim dr2 As DataGridViewRow = CType(.dgv, CustomDataGridView).SelectedRows(0)
+                                Dim dr2 As DataGridViewRow = .dgv.SelectedRows(0)
                                 DR.Cells("Uom ID").Value = dr2.Cells(0).Value
                             End If
                         End With
@@ -493,7 +488,7 @@ Public Class CT_VEN_PO
                 Dim DGV = TryCast(temp_Dialog.Controls("dgv"), CustomDataGridView)
                 AddHandler temp_Dialog.FormClosing, AddressOf Temp_Form_Closing
                 AddHandler DGV.CellDoubleClick, AddressOf Temp_GridView_CellDoubleClick
-                AddHandler CType(DGV, Control).KeyDown, AddressOf Temp_GridView_KeyDown
+                AddHandler DGV.KeyDown, AddressOf Temp_GridView_KeyDown
                 If sender Is T_ID Then
                     ' CTRL tells the selection and closing handlers which field the list fills.
                     CTRL = CTRL_KEYPRESS.T_ID
@@ -541,7 +536,7 @@ Public Class CT_VEN_PO
                 Dim DGV = TryCast(VSHOW.Controls("dgv"), CustomDataGridView)
                 AddHandler VSHOW.FormClosing, AddressOf Temp_Form_Closing
                 AddHandler DGV.CellDoubleClick, AddressOf Temp_GridView_CellDoubleClick
-                AddHandler CType(DGV, Control).KeyDown, AddressOf Temp_GridView_KeyDown
+                AddHandler DGV.KeyDown, AddressOf Temp_GridView_KeyDown
                 Dim DGV_BODY As CustomDataGridView = CType(TC.SelectedTab.Controls(0), CustomDataGridView)
                 Select Case TXT_GRID.Tag
                     Case "Name of Food"
